@@ -14,57 +14,6 @@ Namespace ASP
         Private Shared __stringResource As Object
         Private Shared __fileDependencies As Object
 
-        ''' <summary>
-        ''' The WithEvents fields are assigned inside the builder methods. Handles clauses on them
-        ''' are attached when that assignment runs.
-        ''' </summary>
-        Protected WithEvents ScriptManager1 As ScriptManager
-        Protected WithEvents menuContainer As HtmlGenericControl
-        Protected WithEvents DivBottomImage As HtmlGenericControl
-        Protected WithEvents DivRightCloseButton As HtmlGenericControl
-        Protected WithEvents divRightPanel As HtmlGenericControl
-        Protected WithEvents updateProgress1 As UpdateProgress
-        Protected WithEvents imgPhoto As HtmlImage
-        Protected WithEvents btnContagious As HtmlImage
-        Protected WithEvents btnVulnerble As HtmlImage
-        Protected WithEvents btnEmergency As HtmlImage
-        Protected WithEvents imgMLC As HtmlImage
-        Protected WithEvents imgVIP As HtmlImage
-        Protected WithEvents imgVVIP As HtmlImage
-        Protected WithEvents lblPatientId As HtmlGenericControl
-        Protected WithEvents lblPatientName As HtmlGenericControl
-        Protected WithEvents lblPatientAge As HtmlGenericControl
-        Protected WithEvents lblPatientDob As HtmlGenericControl
-        Protected WithEvents lblPatientContact As HtmlGenericControl
-        Protected WithEvents lblpatientInsurance As HtmlGenericControl
-        Protected WithEvents lblPatientAddress As HtmlGenericControl
-        Protected WithEvents lblPatientOccupation As HtmlGenericControl
-        Protected WithEvents lblIPNumber As HtmlGenericControl
-        Protected WithEvents lblBedNumber As HtmlGenericControl
-        Protected WithEvents lblRoomType As HtmlGenericControl
-        Protected WithEvents lblNursingStation As HtmlGenericControl
-        Protected WithEvents txtRemarks As HtmlTextArea
-        Protected WithEvents btnSaveRemarks As HtmlInputButton
-        Protected WithEvents DivRemarks As HtmlGenericControl
-        Protected WithEvents btnRefreshAllergy As HtmlInputButton
-        Protected WithEvents btnRefreshPatientInfo As HtmlInputButton
-        Protected WithEvents SurgoryHead As HtmlGenericControl
-        Protected WithEvents lblSurgoryName As HtmlGenericControl
-        Protected WithEvents DivAlergy As HtmlGenericControl
-        Protected WithEvents lblAssessment As HtmlGenericControl
-        Protected WithEvents lblApproval As HtmlGenericControl
-        Protected WithEvents imgEmergency As HtmlImage
-        Protected WithEvents DivInfo As HtmlGenericControl
-        Protected WithEvents lblSchdule As HtmlGenericControl
-        Protected WithEvents DivSchedule As HtmlGenericControl
-        Protected WithEvents UpdPanelAllergy As UpdatePanel
-        Protected WithEvents lblVisitDate As HtmlGenericControl
-        Protected WithEvents lblid As HtmlGenericControl
-        Protected WithEvents lblname As HtmlGenericControl
-        Protected WithEvents lbldob As HtmlGenericControl
-        Protected WithEvents lblAge As HtmlGenericControl
-        Protected WithEvents TheatreMenu As HtmlForm
-
         <DebuggerNonUserCode()>
         Public Sub New()
             ' This path is set before anything else, so the Shared initialisation below runs with
