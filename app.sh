@@ -73,7 +73,7 @@ stop)
     ;;
 test)
     build
-    rm -rf .data/test
+    rm -rf .data/test src/App_Data/ErrorLog.txt
     start_db .data/test
     sql .data/test cas < tests/Rows.sql
     start_web
