@@ -23,7 +23,7 @@ start_db() {
     fi
     mariadbd --no-defaults --datadir="$data/mysql" --socket="$data/mysql.sock" --pid-file="$data/mysql.pid" \
         --log-error="$data/mysql.log" --bind-address=127.0.0.1 --port=3307 --user=root \
-        --sql-mode=NO_BACKSLASH_ESCAPES &
+        --sql-mode=NO_BACKSLASH_ESCAPES >> "$data/mysql.log" 2>&1 &
     for _ in $(seq 60); do
         mariadb-admin --no-defaults --socket="$data/mysql.sock" -uroot ping > /dev/null 2>&1 && break
         sleep 1
@@ -66,7 +66,7 @@ serve)
     start_db .data/serve
     start_web
     echo "Sign in:  http://127.0.0.1:8080/Login.aspx?HoCode=H1&UserCode=U1&UserName=User&DoCode=D1"
-    echo "The page: http://127.0.0.1:8080/Theatre/TheatreMenu.aspx?pt_no=...&Tbslno=...&DoCode=...&IpNo=&ScheduleDate=...&VisitDate=..."
+    echo "The page: http://127.0.0.1:8080/Theatre/TheatreMenu.aspx (query string: see README.md)"
     ;;
 stop)
     stop
@@ -74,13 +74,11 @@ stop)
 test)
     build
     rm -rf .data/test src/App_Data/ErrorLog.txt
+    trap stop EXIT
     start_db .data/test
     sql .data/test cas < tests/Rows.sql
     start_web
-    status=0
-    dotnet test tests/Tests.vbproj --nologo "${@:2}" || status=$?
-    stop
-    exit $status
+    dotnet test tests/Tests.vbproj --nologo "${@:2}"
     ;;
 *)
     echo "usage: ./app.sh serve | stop | test" >&2

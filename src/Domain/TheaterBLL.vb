@@ -7,7 +7,7 @@ Namespace Cylaza.Sysatro.CAS.Domain
         ''' leaves empty; they are not applied.
         ''' </summary>
         Public Function GetBookingDetailsWithTbslno(tbSlnoList As String, hoCode As String, filter3 As String, filter4 As String, filter5 As String) As DataTable
-            Return GetDataTable("SELECT TB_SLNO, TBC_RESCHEDULE, IP_NO, PAT_TYPE, TBD_DATE, DO_CODE, VSC_SLNOUNIQ FROM THEATBOOK" &
+            Return GetDataTable("SELECT TBC_RESCHEDULE, IP_NO, PAT_TYPE, TBD_DATE, DO_CODE, VSC_SLNOUNIQ FROM THEATBOOK" &
                 " WHERE TB_SLNO IN (" & tbSlnoList & ") AND HO_CODE = @hoCode",
                 New MySqlParameter("@hoCode", hoCode))
         End Function
