@@ -67,11 +67,16 @@ Public Class DomainTests
 
     ''' <summary>IP_NO|PAT_TYPE|VSC_SLNOUNIQ of the booking.</summary>
     Friend Shared Function Booking(tbSlno As String) As String
-        Using cn As New MySqlConnection(ConfigurationManager.ConnectionStrings("CAS").ConnectionString),
-              cmd As New MySqlCommand("SELECT CONCAT_WS('|', IFNULL(IP_NO, ''), IFNULL(PAT_TYPE, ''), IFNULL(VSC_SLNOUNIQ, '')) FROM THEATBOOK WHERE TB_SLNO = @tbSlno", cn)
-            cmd.Parameters.AddWithValue("@tbSlno", tbSlno)
+        Return CStr(Run("SELECT CONCAT_WS('|', IFNULL(IP_NO, ''), IFNULL(PAT_TYPE, ''), IFNULL(VSC_SLNOUNIQ, '')) FROM THEATBOOK WHERE TB_SLNO = @tbSlno",
+            New MySqlParameter("@tbSlno", tbSlno)))
+    End Function
+
+    ''' <summary>Runs one statement on the tests' database; the first value it returns.</summary>
+    Friend Shared Function Run(sql As String, ParamArray parameters() As MySqlParameter) As Object
+        Using cn As New MySqlConnection(ConfigurationManager.ConnectionStrings("CAS").ConnectionString), cmd As New MySqlCommand(sql, cn)
+            cmd.Parameters.AddRange(parameters)
             cn.Open()
-            Return CStr(cmd.ExecuteScalar())
+            Return cmd.ExecuteScalar()
         End Using
     End Function
 End Class

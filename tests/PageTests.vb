@@ -6,6 +6,8 @@
 Public Class PageTests
     Private Const Site As String = "http://127.0.0.1:8080"
     Private Const Schedule As String = "&ScheduleDate=01/12/2026 10:30:00 AM&VisitDate=01/12/2026"
+    ''' <summary>Booking TB1 of the admitted patient P1.</summary>
+    Private Const Tb1 As String = "pt_no=P1&Tbslno=TB1&DoCode=D1&IpNo=IP1" & Schedule
 
     Private Shared ReadOnly LogFile As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "..", "src", "App_Data", "ErrorLog.txt"))
 
@@ -24,16 +26,16 @@ Public Class PageTests
     <Test>
     Public Sub J1_WithoutSignInTheBrowserIsSentToTheSignInPage()
         Using client As New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False})
-            Dim response As HttpResponseMessage = client.GetAsync(Site & "/Theatre/TheatreMenu.aspx?pt_no=P1&Tbslno=TB1&DoCode=D1&IpNo=IP1" & Schedule).Result
+            Dim response As HttpResponseMessage = client.GetAsync(Site & "/Theatre/TheatreMenu.aspx?" & Tb1).Result
             Assert.That(CInt(response.StatusCode), [Is].EqualTo(302))
             Assert.That(response.Headers.Location.ToString(), Does.EndWith("/Login.aspx"))
         End Using
-        Assert.That(Open("U1", "pt_no=P1&Tbslno=TB1&DoCode=D1&IpNo=IP1" & Schedule), Does.Contain("id=""menuContainer"""))
+        Assert.That(Open("U1", Tb1), Does.Contain("id=""menuContainer"""))
     End Sub
 
     <Test>
     Public Sub J2_MenuGroupsAndItemsOfTheUsersRightsCarryThePatientAndVisit()
-        Dim html As String = Open("U1", "pt_no=P1&Tbslno=TB1&DoCode=D1&IpNo=IP1" & Schedule)
+        Dim html As String = Open("U1", Tb1)
         Assert.That(html, Does.Contain("<label class='GroupTitle' for='ac-1'>Assessment</label>"))
         Assert.That(html, Does.Contain("<label class='GroupTitle' for='ac-2'>Orders</label>"))
         Assert.That(html, Does.Contain("<div id='M1' data-url='../Theatre/PreOp.aspx?Pt_No=P1&amp;DoCode=D1&amp;Tbslno=TB1&amp;AdmitDate=01/12/2026 10:30:00 AM&amp;OPIP=I&amp;IpNo=IP1' class='SMenu '>Pre-op Assessment</div>"))
@@ -43,21 +45,21 @@ Public Class PageTests
 
     <Test>
     Public Sub J2_ExtUrlPlaceholdersAreReplacedAndTheItemOpensInANewWindow()
-        Dim html As String = Open("U1", "pt_no=P1&Tbslno=TB1&DoCode=D1&IpNo=IP1" & Schedule)
+        Dim html As String = Open("U1", Tb1)
         Assert.That(html, Does.Contain("data-url='http://lab.example/view?exturl=1&amp;pid=P1&amp;doc=D1&amp;ip=IP1&amp;user=U1&amp;name=User&amp;from=01/12/2026 10:30:00 AM&amp;Pt_No=P1&amp;DoCode=D1&amp;"))
         Assert.That(html, Does.Contain("class='SMenu ExtUrl'>Lab Viewer</div>"))
     End Sub
 
     <Test>
     Public Sub J2_AUserWithoutRightsHasNoMenu()
-        Dim html As String = Open("U3", "pt_no=P1&Tbslno=TB1&DoCode=D1&IpNo=IP1" & Schedule)
+        Dim html As String = Open("U3", Tb1)
         Assert.That(html, Does.Contain("There is no menu available for you. You have no rights !"))
         Assert.That(html, Does.Not.Contain("class='SMenu"))
     End Sub
 
     <Test>
     Public Sub J3_ABookingOfAnAdmittedPatientIsLinkedToTheAdmission()
-        Open("U1", "pt_no=P1&Tbslno=TB1&DoCode=D1&IpNo=IP1" & Schedule)
+        Open("U1", Tb1)
         Assert.That(DomainTests.Booking("TB1"), [Is].EqualTo("IP1|I|"))
     End Sub
 
@@ -80,7 +82,7 @@ Public Class PageTests
 
     <Test>
     Public Sub J4_ThePatientPanelShowsThePatientAndTheAdmission()
-        Dim html As String = Open("U1", "pt_no=P1&Tbslno=TB1&DoCode=D1&IpNo=IP1" & Schedule)
+        Dim html As String = Open("U1", Tb1)
         Assert.That(html, Does.Contain("<div id=""lblPatientName"" class=""RedRBCurveBox"">John Smith</div>"))
         Assert.That(html, Does.Contain("margin-bottom: 5px;"">Male/ 45Y 2M</div>"))
         Assert.That(html, Does.Contain(">Contacts : 9876543210</div>"))
@@ -119,7 +121,7 @@ Public Class PageTests
 
     <Test>
     Public Sub J5_AllergiesAreNumberedDrugsFirst()
-        Dim html As String = Open("U1", "pt_no=P1&Tbslno=TB1&DoCode=D1&IpNo=IP1" & Schedule)
+        Dim html As String = Open("U1", Tb1)
         Assert.That(html, Does.Contain("<h1 class='AllergyTitle'>Allergies ( 3 Nos. )</h1>"))
         Assert.That(html, Does.Contain("color:gray'>1.</td><td style='vertical-align:top;border-bottom:1px solid rgb(230, 230, 230)'>Penicillin (Amoxil 500) </td>"))
         Assert.That(html, Does.Contain("color:gray'>2.</td><td style='vertical-align:top;border-bottom:1px solid rgb(230, 230, 230)'>Aspirin</td>"))
@@ -134,7 +136,7 @@ Public Class PageTests
 
     <Test>
     Public Sub J6_SurgeryDetailsAndStatusOfTheBooking()
-        Dim html As String = Open("U1", "pt_no=P1&Tbslno=TB1&DoCode=D1&IpNo=IP1" & Schedule)
+        Dim html As String = Open("U1", Tb1)
         Assert.That(html, Does.Contain("<b>" & vbLf & "appendectomy, hernia repair" & vbLf & "</b>"))
         Assert.That(html, Does.Contain("Chief " & vbLf & "Ravi Kumar" & vbLf))
         Assert.That(html, Does.Contain(vbLf & "Main Theatre" & vbLf))
@@ -155,14 +157,14 @@ Public Class PageTests
 
     <Test>
     Public Sub J6_StatusLabelsAreHiddenWhenAssessmentAndApprovalAreOff()
-        Settings("UPDATE HOSPITALSETTINGS SET MHC_ASSESSMENTENABLED = 'N', MHC_SURGEONAPROVALREQD = 'N'")
+        DomainTests.Run("UPDATE HOSPITALSETTINGS SET MHC_ASSESSMENTENABLED = 'N', MHC_SURGEONAPROVALREQD = 'N'")
         Try
-            Dim html As String = Open("U1", "pt_no=P1&Tbslno=TB1&DoCode=D1&IpNo=IP1" & Schedule)
+            Dim html As String = Open("U1", Tb1)
             Assert.That(html, Does.Not.Contain("id=""lblAssessment"""))
             Assert.That(html, Does.Not.Contain("id=""lblApproval"""))
             Assert.That(html, Does.Contain("id=""imgEmergency"""))
         Finally
-            Settings("UPDATE HOSPITALSETTINGS SET MHC_ASSESSMENTENABLED = 'Y', MHC_SURGEONAPROVALREQD = 'Y'")
+            DomainTests.Run("UPDATE HOSPITALSETTINGS SET MHC_ASSESSMENTENABLED = 'Y', MHC_SURGEONAPROVALREQD = 'Y'")
         End Try
     End Sub
 
@@ -180,12 +182,5 @@ Public Class PageTests
         Dim html As String = Open("U1", "pt_no=P1%22%27&Tbslno=TB1&DoCode=D1&IpNo=IP1" & Schedule)
         Assert.That(html, Does.Contain("<title>Theatre Menu P1&quot;&#39;</title>"))
         Assert.That(html, Does.Contain("<meta name=""PatientNo"" content=""P1&quot;&#39;"" />"))
-    End Sub
-
-    Private Shared Sub Settings(sql As String)
-        Using cn As New MySqlConnection(ConfigurationManager.ConnectionStrings("CAS").ConnectionString), cmd As New MySqlCommand(sql, cn)
-            cn.Open()
-            cmd.ExecuteNonQuery()
-        End Using
     End Sub
 End Class
