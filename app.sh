@@ -46,7 +46,7 @@ start_web() {
     echo $! > "$ROOT/.data/fastcgi.pid"
     nginx -p "$ROOT" -c nginx.conf
     for _ in $(seq 60); do
-        curl -s -o /dev/null http://127.0.0.1:8080/Login.aspx && return
+        curl -sf -o /dev/null http://127.0.0.1:8080/Login.aspx && return
         sleep 1
     done
 }

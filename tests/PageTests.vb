@@ -132,6 +132,7 @@ Public Class PageTests
     Public Sub J5_APatientWithoutAllergiesHasNoAllergyPanel()
         Dim html As String = Open("U1", "pt_no=P2&Tbslno=TB2&DoCode=D1&IpNo=" & Schedule)
         Assert.That(html, Does.Not.Contain("id=""DivAlergy"""))
+        Assert.That(html, Does.Contain("id=""DivRemarks"" style=""width: 100%;display:none;"""))
     End Sub
 
     <Test>

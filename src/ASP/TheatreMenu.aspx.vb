@@ -39,7 +39,7 @@ Namespace ASP
 
         ''' <summary>
         ''' False means handlers such as Page_Load are not attached by name. Page events must be
-        ''' hooked with Handles clauses, using the WithEvents fields below.
+        ''' hooked with Handles clauses, using the WithEvents fields of NS_PatientMenu.
         ''' </summary>
         Protected Overrides ReadOnly Property SupportAutoEvents As Boolean
             Get
@@ -414,7 +414,7 @@ Namespace ASP
             DivRemarks = ctrl
             ctrl.TemplateControl = Me
             ctrl.ID = "DivRemarks"
-            CType(ctrl, IAttributeAccessor).SetAttribute("style", "width: 100%")
+            CType(ctrl, IAttributeAccessor).SetAttribute("style", "width: 100%;")
             Dim remarks As HtmlTextArea
             Dim saveRemarks As HtmlInputButton
             Dim parser As IParserAccessor = ctrl
