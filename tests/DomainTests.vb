@@ -54,8 +54,9 @@ Public Class DomainTests
     Public Sub AllergiesAreOfTheTypeAskedAndAtMostMaxRows()
         Dim allergies As New AllergiesBLL
         Assert.That(allergies.RetrieveAsDt("P1", 50, "D").Rows.Count, [Is].EqualTo(2))
-        Assert.That(allergies.RetrieveAsDt("P1", 1, "D").Rows(0)("GenericName"), [Is].EqualTo("penicillin"))
-        Assert.That(allergies.RetrieveAsDt("P1", 1, "D").Rows.Count, [Is].EqualTo(1))
+        Dim first As DataTable = allergies.RetrieveAsDt("P1", 1, "D")
+        Assert.That(first.Rows(0)("GenericName"), [Is].EqualTo("penicillin"))
+        Assert.That(first.Rows.Count, [Is].EqualTo(1))
         Assert.That(allergies.RetrieveAsDt("P1", 50, "X").Rows(0)("OTHERALLERGY"), [Is].EqualTo("peanuts"))
     End Sub
 
