@@ -377,7 +377,7 @@ Partial Public Class NS_PatientMenu
                     strHtml.Append("<tr>")
                     strHtml.Append("<td style='padding-right:8px;vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);color:gray'>" & intCount & ".")
                     strHtml.Append("</td><td style='vertical-align:top;border-bottom:1px solid rgb(230, 230, 230)'>")
-                    strHtml.Append(StrConv(drDrugAllergy("GenericName") & IIf(IsDBNull(drDrugAllergy("MedicineItem")), "", " (" & drDrugAllergy("MedicineItem") & ") "), VbStrConv.ProperCase))
+                    strHtml.Append(HttpUtility.HtmlEncode(StrConv(drDrugAllergy("GenericName") & IIf(IsDBNull(drDrugAllergy("MedicineItem")), "", " (" & drDrugAllergy("MedicineItem") & ") "), VbStrConv.ProperCase)))
                     strHtml.Append("</td></tr>")
                 Next
                 For Each drNonDrgAllergy In dtNonDrgAllergy.Select()
@@ -388,7 +388,7 @@ Partial Public Class NS_PatientMenu
                     strHtml.Append("<tr>")
                     strHtml.Append("<td style='padding-right:8px;vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);color:gray'>" & intCount & ".")
                     strHtml.Append("</td><td style='vertical-align:top;border-bottom:1px solid rgb(230, 230, 230)'>")
-                    strHtml.Append(StrConv(drNonDrgAllergy("ALGYTYPE") & " (" & drNonDrgAllergy("OTHERALLERGY") & ") ", VbStrConv.ProperCase))
+                    strHtml.Append(HttpUtility.HtmlEncode(StrConv(drNonDrgAllergy("ALGYTYPE") & " (" & drNonDrgAllergy("OTHERALLERGY") & ") ", VbStrConv.ProperCase)))
                     strHtml.Append("</td></tr>")
                 Next
                 strHtml.Append("</table>")

@@ -57,7 +57,7 @@ Public Class DomainTests
         Dim first As DataTable = allergies.RetrieveAsDt("P1", 1, "D")
         Assert.That(first.Rows(0)("GenericName"), [Is].EqualTo("penicillin"))
         Assert.That(first.Rows.Count, [Is].EqualTo(1))
-        Assert.That(allergies.RetrieveAsDt("P1", 50, "X").Rows(0)("OTHERALLERGY"), [Is].EqualTo("peanuts"))
+        Assert.That(allergies.RetrieveAsDt("P1", 50, "X").Rows(0)("OTHERALLERGY"), [Is].EqualTo("peanuts & cashews"))
     End Sub
 
     <Test>

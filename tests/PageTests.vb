@@ -125,7 +125,7 @@ Public Class PageTests
         Assert.That(html, Does.Contain("<h1 class='AllergyTitle'>Allergies ( 3 Nos. )</h1>"))
         Assert.That(html, Does.Contain("color:gray'>1.</td><td style='vertical-align:top;border-bottom:1px solid rgb(230, 230, 230)'>Penicillin (Amoxil 500) </td>"))
         Assert.That(html, Does.Contain("color:gray'>2.</td><td style='vertical-align:top;border-bottom:1px solid rgb(230, 230, 230)'>Aspirin</td>"))
-        Assert.That(html, Does.Contain("color:gray'>3.</td><td style='vertical-align:top;border-bottom:1px solid rgb(230, 230, 230)'>Food (Peanuts) </td>"))
+        Assert.That(html, Does.Contain("color:gray'>3.</td><td style='vertical-align:top;border-bottom:1px solid rgb(230, 230, 230)'>Food (Peanuts &amp; Cashews) </td>"))
     End Sub
 
     <Test>

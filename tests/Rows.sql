@@ -16,7 +16,7 @@ INSERT INTO PATIENT VALUES
 INSERT INTO ALLERGY (PT_NO, ALC_TYPE, GenericName, MedicineItem, ALGYTYPE, OTHERALLERGY) VALUES
     ('P1', 'D', 'penicillin', 'amoxil 500', NULL, NULL),
     ('P1', 'D', 'aspirin', NULL, NULL, NULL),
-    ('P1', 'X', NULL, NULL, 'food', 'peanuts');
+    ('P1', 'X', NULL, NULL, 'food', 'peanuts & cashews');
 INSERT INTO IPADMISSION VALUES ('IP1', 'P1', 'H1', NULL, 'B12', 'Deluxe', 'NS 3'), ('IP0', 'P2', 'H1', '2026-11-01', 'B1', 'General', 'NS 1');
 INSERT INTO OPVISIT VALUES (1, 'P2', '2026-11-01 09:00:00'), (2, 'P2', '2026-11-20 09:00:00'), (3, 'P2', '2026-12-20 09:00:00');
 INSERT INTO OPVISITDOCTOR VALUES (11, 1, 'D1', 'V1'), (12, 2, 'D1', 'V2'), (13, 3, 'D1', 'V3'), (14, 2, 'D2', 'V4');
