@@ -208,7 +208,9 @@ Partial Public Class NS_PatientMenu
                 lblPatientName.InnerText = StrConv(CStr(dtPatientDetails.Rows(0)("PTC_PTNAME")), VbStrConv.ProperCase)
                 lblname.InnerText = StrConv(CStr(dtPatientDetails.Rows(0)("PTC_PTNAME")), VbStrConv.ProperCase)
 
-
+                If Not IsDBNull(dtPatientDetails.Rows(0)("PTD_DOB")) Then
+                    ImagePath = genF.GetDateString(dtPatientDetails.Rows(0)("PTD_DOB"), "dd/MM/yyyy")
+                End If
                 lblPatientDob.InnerText = ImagePath
                 If Not IsNothing(Request("ScheduleDate")) Then
                     If Request("ScheduleDate").Trim.Length > 0 Then

@@ -10,9 +10,9 @@ INSERT INTO MENU VALUES
     ('M5', 'Nurse Chart', '../Nursing/Chart.aspx', 2, 'TH', 'N', 'PM');
 INSERT INTO USERMENURIGHTS VALUES ('H1', 'U1', 'M1'), ('H1', 'U1', 'M2'), ('H1', 'U1', 'M3'), ('H1', 'U1', 'M4'), ('H1', 'U1', 'M5'), ('H2', 'U2', 'M1');
 INSERT INTO PATIENT VALUES
-    ('P1', 'john smith', 'M', 45, 2, 0, '9876543210', 'star health', 'house 4', 'main road', NULL, 'kochi', '682001', 'diabetic', 'teacher', 'p1.png', 'CN'),
-    ('P2', 'mary joseph', 'F', 30, 0, 0, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL),
-    ('P3', 'sam lee', 'M', 0, 0, 12, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, 'VL');
+    ('P1', 'john smith', 'M', 45, 2, 0, '9876543210', 'star health', 'house 4', 'main road', NULL, 'kochi', '682001', 'diabetic', 'teacher', 'p1.png', 'CN', '1981-10-02'),
+    ('P2', 'mary joseph', 'F', 30, 0, 0, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL),
+    ('P3', 'sam lee', 'M', 0, 0, 12, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, 'VL', NULL);
 INSERT INTO ALLERGY (PT_NO, ALC_TYPE, GenericName, MedicineItem, ALGYTYPE, OTHERALLERGY) VALUES
     ('P1', 'D', 'penicillin', 'amoxil 500', NULL, NULL),
     ('P1', 'D', 'aspirin', NULL, NULL, NULL),
