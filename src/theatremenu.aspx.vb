@@ -26,7 +26,6 @@ Partial Public Class NS_PatientMenu
         Dim strHtml As New StringBuilder
         Dim MenuUrl As String = ""
         Try
-            Dim PT_NO = ""
             Dim Visitno = ""
             Dim VisitKey = ""
             Dim IP_NO = ""
@@ -47,7 +46,7 @@ Partial Public Class NS_PatientMenu
                     If ipno.Trim().Length > 0 Then
                         IP_NO = ipno
                         Dim dbresult As Boolean = False
-                        dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), PT_NO, VisitKey, IP_NO)
+                        dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
                     Else
                         'If patient is not present as inpatient
                         Dim visitKeyTab As DataTable = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().GetVisitKey(Request("pt_no"), dtTbNo.Rows(0)("TBD_DATE"))
@@ -55,10 +54,10 @@ Partial Public Class NS_PatientMenu
                             Dim Tab_Uniq As DataTable = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().GetUniqueVisitKey(visitKeyTab.Rows(0)("VSC_SLNO"), dtTbNo.Rows(0)("DO_CODE"))
                             If Tab_Uniq.Rows.Count > 0 Then
                                 VisitKey = Tab_Uniq.Rows(0)("VSC_SLNOUNIQ")
-                                PT_NO = Tab_Uniq.Rows(0)("VISITNO")
+                                Visitno = Tab_Uniq.Rows(0)("VISITNO")
 
                                 Dim dbresult As Boolean = False
-                                dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), PT_NO, VisitKey, IP_NO)
+                                dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
                             End If
                         End If
                     End If
@@ -70,7 +69,7 @@ Partial Public Class NS_PatientMenu
                         If ipno.Trim().Length > 0 Then
                             IP_NO = ipno
                             Dim dbresult As Boolean = False
-                            dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), PT_NO, VisitKey, IP_NO)
+                            dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
                         Else
                             'If patient is not present as inpatient
                             Dim visitKeyTab As DataTable = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().GetVisitKeyWithDate(Request("pt_no"), dtTbNo.Rows(0)("TBD_DATE"))
@@ -79,7 +78,7 @@ Partial Public Class NS_PatientMenu
                                 If Tab_Uniq.Rows.Count > 0 Then
                                     If Tab_Uniq.Rows(0)("VSC_SLNOUNIQ") = dtTbNo.Rows(0)("VSC_SLNOUNIQ") And Tab_Uniq.Rows(0)("VISITNO") = dtTbNo.Rows(0)("IP_NO") Then
                                         VisitKey = Tab_Uniq.Rows(0)("VSC_SLNOUNIQ")
-                                        PT_NO = Tab_Uniq.Rows(0)("VISITNO")
+                                        Visitno = Tab_Uniq.Rows(0)("VISITNO")
 
                                     End If
                                 End If
@@ -93,7 +92,7 @@ Partial Public Class NS_PatientMenu
                     If ipno.Trim().Length > 0 Then
                         IP_NO = ipno
                         Dim dbresult As Boolean = False
-                        dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), PT_NO, VisitKey, IP_NO)
+                        dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
                     Else
                         Dim visitKeyTab As DataTable = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().GetVisitKey(Request("pt_no"), Nothing)
                         If visitKeyTab.Rows.Count > 0 Then
@@ -101,10 +100,10 @@ Partial Public Class NS_PatientMenu
                             If Tab_Uniq.Rows.Count > 0 Then
 
                                 VisitKey = Tab_Uniq.Rows(0)("VSC_SLNOUNIQ")
-                                PT_NO = Tab_Uniq.Rows(0)("VISITNO")
+                                Visitno = Tab_Uniq.Rows(0)("VISITNO")
 
                                 Dim dbresult As Boolean = False
-                                dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), PT_NO, VisitKey, IP_NO)
+                                dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
                             End If
                         End If
                     End If
@@ -148,10 +147,10 @@ Partial Public Class NS_PatientMenu
                 If IP_NO.Trim.Length > 0 Then
                     MenuUrl = MenuUrl & "&OPIP=I"
                     MenuUrl = MenuUrl & "&IpNo=" & IP_NO.Trim()
-                ElseIf (PT_NO.Trim.Length > 0 And VisitKey.Trim.Length > 0) Then
+                ElseIf (Visitno.Trim.Length > 0 And VisitKey.Trim.Length > 0) Then
                     MenuUrl = MenuUrl & "&OPIP=O"
-                    If (PT_NO.Trim.Length > 0) Then
-                        MenuUrl = MenuUrl & "&VisitNo=" & PT_NO.Trim()
+                    If (Visitno.Trim.Length > 0) Then
+                        MenuUrl = MenuUrl & "&VisitNo=" & Visitno.Trim()
                     End If
                     If (VisitKey.Trim.Length > 0) Then
                         MenuUrl = MenuUrl & "&VisitKey=" & VisitKey.Trim()
@@ -163,7 +162,7 @@ Partial Public Class NS_PatientMenu
 
                 PrvMenuGroupId = drMenu("MenuGroupId")
             Next
-            If (PT_NO.Trim.Length <= 0 And VisitKey.Trim.Length <= 0 And IP_NO.Trim.Length <= 0) Then
+            If (Visitno.Trim.Length <= 0 And VisitKey.Trim.Length <= 0 And IP_NO.Trim.Length <= 0) Then
                 DivBottomImage.Visible = True
                 DivBottomImage.InnerText = " Patient has no OP/IP visit against booked doctor, please take a visit and continue. "
             Else
