@@ -190,7 +190,7 @@ Partial Public Class NS_PatientMenu
         Dim bllPatient As New PatientBLL
         Dim dtPatientDetails As New DataTable
         Dim genF As GenFunction = New GenFunction
-        Dim ImagePath As String
+        Dim LabelText As String
         Dim bllSettings As New SettingsBLL
         Dim bllReference As New ReferenceBLL
         Dim hospitalSettings As HospitalSettingsDto = New HospitalSettingsDto()
@@ -208,9 +208,9 @@ Partial Public Class NS_PatientMenu
                 lblname.InnerText = StrConv(CStr(dtPatientDetails.Rows(0)("PTC_PTNAME")), VbStrConv.ProperCase)
 
                 If Not IsDBNull(dtPatientDetails.Rows(0)("PTD_DOB")) Then
-                    ImagePath = genF.GetDateString(dtPatientDetails.Rows(0)("PTD_DOB"), "dd/MM/yyyy")
+                    LabelText = genF.GetDateString(dtPatientDetails.Rows(0)("PTD_DOB"), "dd/MM/yyyy")
                 End If
-                lblPatientDob.InnerText = ImagePath
+                lblPatientDob.InnerText = LabelText
                 If Not IsNothing(Request("ScheduleDate")) Then
                     If Request("ScheduleDate").Trim.Length > 0 Then
                         Dim visitDate As Date
@@ -229,38 +229,38 @@ Partial Public Class NS_PatientMenu
                     RunScript(" $(document).ready(function () {$('#divVisitInfo').css('background-color', 'rgb(245, 11, 11)');});", False)
                     RunScript(" $(document).ready(function () {$('#divVisitInfo').attr('title', 'Back Date Visit');});", False)
                 End If
-                lbldob.InnerText = ImagePath
-                ImagePath = ""
+                lbldob.InnerText = LabelText
+                LabelText = ""
                 Select Case dtPatientDetails.Rows(0)("PTC_SEX")
                     Case "M"
-                        ImagePath = "Male"
+                        LabelText = "Male"
                     Case "F"
-                        ImagePath = "Female"
+                        LabelText = "Female"
                     Case "T"
-                        ImagePath = "Transgender"
+                        LabelText = "Transgender"
                     Case "O"
-                        ImagePath = "Other"
+                        LabelText = "Other"
                     Case Else
-                        ImagePath = "Other"
+                        LabelText = "Other"
                 End Select
 
                 If dtPatientDetails.Rows(0)("PTN_YEARAGE") > 0 Then
-                    If ImagePath <> "" Then
-                        ImagePath &= "/ "
+                    If LabelText <> "" Then
+                        LabelText &= "/ "
                     End If
-                    ImagePath &= dtPatientDetails.Rows(0)("PTN_YEARAGE") & "Y"
+                    LabelText &= dtPatientDetails.Rows(0)("PTN_YEARAGE") & "Y"
                 End If
                 If dtPatientDetails.Rows(0)("PTN_MONTHAGE") > 0 Then
-                    If ImagePath <> "" Then
-                        ImagePath &= " "
+                    If LabelText <> "" Then
+                        LabelText &= " "
                     End If
-                    ImagePath &= dtPatientDetails.Rows(0)("PTN_MONTHAGE") & "M"
+                    LabelText &= dtPatientDetails.Rows(0)("PTN_MONTHAGE") & "M"
                 End If
                 If dtPatientDetails.Rows(0)("PTN_DAYAGE") > 0 Then
-                    If ImagePath <> "" Then
-                        ImagePath &= " "
+                    If LabelText <> "" Then
+                        LabelText &= " "
                     End If
-                    ImagePath &= dtPatientDetails.Rows(0)("PTN_DAYAGE") & "D"
+                    LabelText &= dtPatientDetails.Rows(0)("PTN_DAYAGE") & "D"
                 End If
                 Dim PatInfection As String
                 PatInfection = bllReference.CheckInfectionStatus(Request("Pt_no"))
@@ -289,34 +289,34 @@ Partial Public Class NS_PatientMenu
                         lblNursingStation.Style.Add("display", "none")
                     End If
                 End If
-                lblPatientAge.InnerText = ImagePath
-                lblAge.InnerText = ImagePath
+                lblPatientAge.InnerText = LabelText
+                lblAge.InnerText = LabelText
 
                 'CONTACT NO
                 lblPatientContact.InnerText = IIf(IsDBNull(dtPatientDetails.Rows(0)("PTC_MOBILE")), "", "Contacts : " & dtPatientDetails.Rows(0)("PTC_MOBILE"))
                 lblpatientInsurance.InnerText = IIf(IsDBNull(dtPatientDetails.Rows(0)("PTC_INSURANCECOMPANY")), "", dtPatientDetails.Rows(0)("PTC_INSURANCECOMPANY"))
 
-                ImagePath = ""
+                LabelText = ""
                 If Not IsDBNull(dtPatientDetails.Rows(0)("PTC_LOADD1")) Then
-                    ImagePath = dtPatientDetails.Rows(0)("PTC_LOADD1") & ", "
+                    LabelText = dtPatientDetails.Rows(0)("PTC_LOADD1") & ", "
                 End If
                 If Not IsDBNull(dtPatientDetails.Rows(0)("PTC_LOADD2")) Then
-                    ImagePath = ImagePath & dtPatientDetails.Rows(0)("PTC_LOADD2") & ", "
+                    LabelText = LabelText & dtPatientDetails.Rows(0)("PTC_LOADD2") & ", "
                 End If
                 If Not IsDBNull(dtPatientDetails.Rows(0)("PTC_LOADD3")) Then
-                    ImagePath = ImagePath & dtPatientDetails.Rows(0)("PTC_LOADD3") & ", "
+                    LabelText = LabelText & dtPatientDetails.Rows(0)("PTC_LOADD3") & ", "
                 End If
                 If Not IsDBNull(dtPatientDetails.Rows(0)("PTC_LOADD4")) Then
-                    ImagePath = ImagePath & dtPatientDetails.Rows(0)("PTC_LOADD4") & ", "
+                    LabelText = LabelText & dtPatientDetails.Rows(0)("PTC_LOADD4") & ", "
                 End If
                 If Not IsDBNull(dtPatientDetails.Rows(0)("PTC_LOPIN")) Then
-                    ImagePath = ImagePath & dtPatientDetails.Rows(0)("PTC_LOPIN") & ", "
+                    LabelText = LabelText & dtPatientDetails.Rows(0)("PTC_LOPIN") & ", "
                 End If
-                ImagePath = ImagePath.Trim()
-                If ImagePath.Length > 0 Then
-                    ImagePath = StrConv(ImagePath.Substring(0, ImagePath.Length - 1), VbStrConv.ProperCase)
+                LabelText = LabelText.Trim()
+                If LabelText.Length > 0 Then
+                    LabelText = StrConv(LabelText.Substring(0, LabelText.Length - 1), VbStrConv.ProperCase)
                 End If
-                lblPatientAddress.InnerText = ImagePath
+                lblPatientAddress.InnerText = LabelText
                 DivRemarks.Style("display") = "none"
                 If Not IsDBNull(dtPatientDetails.Rows(0)("PtAlertRemarks")) Then
                     txtRemarks.InnerText = StrConv(dtPatientDetails.Rows(0)("PtAlertRemarks"), VbStrConv.ProperCase)
@@ -359,7 +359,7 @@ Partial Public Class NS_PatientMenu
         Dim dtNonDrgAllergy As DataTable
         Dim drDrugAllergy As DataRow
         Dim drNonDrgAllergy As DataRow
-        Dim ImagePath As String = ""
+        Dim AllergyText As String = ""
         Dim strHtml As New StringBuilder
         Try
             Dim intCount As Integer = 0
@@ -371,8 +371,8 @@ Partial Public Class NS_PatientMenu
                 strHtml.Append("<div  style='max-height:190px;overflow:auto;margin-top:5px;'>")
                 strHtml.Append("<table style='width:100%'>")
                 For Each drDrugAllergy In dtDrugAllergy.Select()
-                    If ImagePath.Length > 0 Then
-                        ImagePath &= "<br/>"
+                    If AllergyText.Length > 0 Then
+                        AllergyText &= "<br/>"
                     End If
                     intCount += 1
                     strHtml.Append("<tr>")
@@ -382,8 +382,8 @@ Partial Public Class NS_PatientMenu
                     strHtml.Append("</td></tr>")
                 Next
                 For Each drNonDrgAllergy In dtNonDrgAllergy.Select()
-                    If ImagePath.Length > 0 Then
-                        ImagePath &= "<br/>"
+                    If AllergyText.Length > 0 Then
+                        AllergyText &= "<br/>"
                     End If
                     intCount += 1
                     strHtml.Append("<tr>")
