@@ -45,8 +45,7 @@ Partial Public Class NS_PatientMenu
                     Dim ipno As String = New Cylaza.Sysatro.CAS.Domain.PAssessmentBLL().GetPatientIPNo(Request("pt_no"), CStr(Session("HoCode")))
                     If ipno.Trim().Length > 0 Then
                         IP_NO = ipno
-                        Dim dbresult As Boolean = False
-                        dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
+                        Call New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
                     Else
                         'If patient is not present as inpatient
                         Dim visitKeyTab As DataTable = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().GetVisitKey(Request("pt_no"), dtTbNo.Rows(0)("TBD_DATE"))
@@ -56,8 +55,7 @@ Partial Public Class NS_PatientMenu
                                 VisitKey = Tab_Uniq.Rows(0)("VSC_SLNOUNIQ")
                                 Visitno = Tab_Uniq.Rows(0)("VISITNO")
 
-                                Dim dbresult As Boolean = False
-                                dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
+                                Call New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
                             End If
                         End If
                     End If
@@ -68,8 +66,7 @@ Partial Public Class NS_PatientMenu
                         Dim ipno As String = New Cylaza.Sysatro.CAS.Domain.PAssessmentBLL().GetPatientIPNo(Request("pt_no"), CStr(Session("HoCode")))
                         If ipno.Trim().Length > 0 Then
                             IP_NO = ipno
-                            Dim dbresult As Boolean = False
-                            dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
+                            Call New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
                         Else
                             'If patient is not present as inpatient
                             Dim visitKeyTab As DataTable = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().GetVisitKeyWithDate(Request("pt_no"), dtTbNo.Rows(0)("TBD_DATE"))
@@ -91,8 +88,7 @@ Partial Public Class NS_PatientMenu
                     Dim ipno As String = New Cylaza.Sysatro.CAS.Domain.PAssessmentBLL().GetPatientIPNo(Request("pt_no"), CStr(Session("HoCode")))
                     If ipno.Trim().Length > 0 Then
                         IP_NO = ipno
-                        Dim dbresult As Boolean = False
-                        dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
+                        Call New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
                     Else
                         Dim visitKeyTab As DataTable = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().GetVisitKey(Request("pt_no"), Nothing)
                         If visitKeyTab.Rows.Count > 0 Then
@@ -102,8 +98,7 @@ Partial Public Class NS_PatientMenu
                                 VisitKey = Tab_Uniq.Rows(0)("VSC_SLNOUNIQ")
                                 Visitno = Tab_Uniq.Rows(0)("VISITNO")
 
-                                Dim dbresult As Boolean = False
-                                dbresult = New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
+                                Call New Cylaza.Sysatro.CAS.Domain.TheaterBLL().UpdateVisitInTheatBook(Request("Tbslno"), Session("HoCode"), Visitno, VisitKey, IP_NO)
                             End If
                         End If
                     End If
@@ -225,7 +220,7 @@ Partial Public Class NS_PatientMenu
                 Else
                     lblVisitDate.InnerText = String.Empty
                 End If
-                If (Request("VisitDate") <> genF.GetDateString(CDate(Date.Today), "dd/MM/yyyy")) Then
+                If (Request("VisitDate") <> genF.GetDateString(Date.Today, "dd/MM/yyyy")) Then
                     RunScript(" $(document).ready(function () {$('#divVisitInfo').css('background-color', 'rgb(245, 11, 11)');});", False)
                     RunScript(" $(document).ready(function () {$('#divVisitInfo').attr('title', 'Back Date Visit');});", False)
                 End If
@@ -339,8 +334,7 @@ Partial Public Class NS_PatientMenu
 
             End If
 
-            Dim doctorSettings = New DoctorSettingsDto()
-            doctorSettings = bllSettings.GetDoctorSettings(Session("DoCode"))
+            Dim doctorSettings = bllSettings.GetDoctorSettings(Session("DoCode"))
             Select Case doctorSettings.FixedConsultPanel
                 Case 1
                     RunScript("$('img','#DivDialogTitle').click();", True)
@@ -440,7 +434,6 @@ Partial Public Class NS_PatientMenu
         Dim dtPatientBooking As DataTable
         Dim dtStatusInfo As DataTable
         Dim bllTheater As TheaterBLL = New TheaterBLL()
-        dtPatientBooking = New DataTable()
         Dim strCriteria As String
         Dim strHtml As StringBuilder = New StringBuilder()
         strCriteria = "  THEATBOOK.TB_SLNO='" + Replace(Trim(Request("Tbslno")), "'", "''") + "' and "
@@ -484,7 +477,6 @@ Partial Public Class NS_PatientMenu
             strHtml.AppendLine("</table>")
         End If
         lblSurgoryName.InnerHtml = strHtml.ToString()
-        dtStatusInfo = New DataTable()
         dtStatusInfo = bllTheater.GetStatusInfoByTbSlno(Trim(Request("Tbslno")))
         If Not IsNothing(dtStatusInfo) And dtStatusInfo.Rows.Count > 0 Then
             If dtStatusInfo.Rows(0)("TBC_EMERGENCY") = "Y" Then
@@ -503,8 +495,7 @@ Partial Public Class NS_PatientMenu
             Else
                 lblAssessment.Visible = False
             End If
-            Dim dtApproval As DataTable = New DataTable()
-            dtApproval = bllTheater.GetApprovalEnabled()
+            Dim dtApproval As DataTable = bllTheater.GetApprovalEnabled()
             If Not IsNothing(dtApproval) And dtApproval.Rows.Count > 0 Then
                 If (dtApproval.Rows(0)("MHC_SURGEONAPROVALREQD") = "Y" Or dtApproval.Rows(0)("MHC_ANAESTHAPROVALREQD") = "Y" Or dtApproval.Rows(0)("MHC_EQUIPMENTAPROVALREQD") = "Y" Or dtApproval.Rows(0)("MHC_SCRUPNSAPROVALREQD") = "Y" Or dtApproval.Rows(0)("MHC_CIRCULNSAPROVALREQD") = "Y") Then
                     If dtStatusInfo.Rows(0)("TBC_RESAPPROVSTATUS") = "N" Then
